@@ -691,7 +691,7 @@ Public Class FrmComissoes
     End Function
 #End Region
 #Region "Totais Grelha"
-    Private Sub Grid_QueryCellStyleInfo(ByVal sender As Object, ByVal e As Syncfusion.Windows.Forms.Grid.Grouping.GridTableCellStyleInfoEventArgs)
+    Private Sub Grid_QueryCellStyleInfo(ByVal sender As Object, ByVal e As Syncfusion.Windows.Forms.Grid.Grouping.GridTableCellStyleInfoEventArgs) Handles Grid.QueryCellStyleInfo
         ' The caption text takes the group key from the group's last record. Groups with no
         ' records keep their default text.
         If e.Style.TableCellIdentity.TableCellType = 49 Then

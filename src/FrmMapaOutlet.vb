@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Public Class FrmMapaOutlet
-    Dim sFicheiroisi As String
+    Dim sFicheiroisi As String = sNomeAplicacao
     Dim sPercurso As String
     Dim myQueroSair As Boolean = False
     Dim bValidar As Boolean = False
@@ -33,7 +33,7 @@ Public Class FrmMapaOutlet
         Cb_Excluir.Checked = False
     End Sub
 
-    Private Sub LigaBD()
+    Public Sub LigaBD()
         Dim Percurso As String = String.Empty
 
         KeyPreview = True
