@@ -85,8 +85,8 @@ Public Class FrmMapaOutlet
                 .SqlUser = SqlUser.ToString
                 .SqlPassword = SqlPassword.ToString
                 .NomeBaseDados = sDatabaseName
-                ' Windows paths are case-insensitive, so this names the same file as Percurso.
-                .FicheiroIni = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\LORVENO\" & sFicheiroisi & ".isi"
+                ' The same file as Percurso, written in the same case for file systems that tell case apart.
+                .FicheiroIni = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\Lorveno\" & sFicheiroisi & ".isi"
             End With
         End If
         oBase2 = Nothing

@@ -59,6 +59,19 @@ Module Apoio
         Inserir("DocGCLin", New Object() {"TpDocum", sTpDoc, "Serie", "A", "Ano", 2026, "NNumDoc", nNumero, "NumLinha", nLinha, "Artigo", sArtigo}.Concat(aCampos).ToArray)
     End Sub
 
+    ' A file for a report, in a new folder whose path has no dot.
+    Public Function NovoFicheiro(ByVal sNome As String) As String
+        Dim sPasta As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(sPasta)
+        Return IO.Path.Combine(sPasta, sNome)
+    End Function
+
+    Public Function Celula(ByVal sFicheiro As String, ByVal sEndereco As String) As NPOI.SS.UserModel.ICell
+        Dim oEndereco As New NPOI.SS.Util.CellReference(sEndereco)
+        Dim oLinha As NPOI.SS.UserModel.IRow = NPOI.SS.UserModel.WorkbookFactory.Create(sFicheiro).GetSheetAt(0).GetRow(oEndereco.Row)
+        Return oLinha?.GetCell(oEndereco.Col)
+    End Function
+
     ' A job that ends by opening its report with Process.Start fails there under Mono: the report is
     ' written by then.
     Public Sub CorrerAteAbrir(ByVal oBotao As Button)

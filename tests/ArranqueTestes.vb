@@ -4,7 +4,7 @@ Public Class ArranqueTestes
         Ligar()
 
         Dim sPerfil As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
-        Assert.Equal(sPerfil & "\LORVENO\" & sNomeAplicacao & ".isi", mySession.FicheiroIni)
+        Assert.Equal(sPerfil & "\Lorveno\" & sNomeAplicacao & ".isi", mySession.FicheiroIni)
         Assert.Equal(SERVIDOR, mySession.Servidor)
         Assert.Equal(UTILIZADOR, mySession.SqlUser)
         Assert.Equal(BASE_DADOS, mySession.NomeBaseDados)
