@@ -215,10 +215,10 @@ Public Class FrmBussola
                 tbDescontos.Rows(0).Item("Desconto") = dDesconto
                 oDados.AtualizaDesconto(tbDescontos, sGrupo, sModelo, sCliente, sAN)
             Else
-                ' New codes are the highest existing code plus one, or 1 when the read returns no
-                ' row: MaxCodigo 41 gives 42.
+                ' New codes are the highest existing code plus one, or 1 when there is no code yet
+                ' (MaxCodigo is null): MaxCodigo 41 gives 42.
                 tbDescontos = oDados.LerProximo()
-                If tbDescontos.Rows.Count = 0 Then
+                If tbDescontos.Rows.Count = 0 OrElse IsDBNull(tbDescontos.Rows(0).Item("MaxCodigo")) Then
                     sCodigo = 1
                 Else
                     sCodigo = tbDescontos.Rows(0).Item("MaxCodigo") + 1

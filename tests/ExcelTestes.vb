@@ -101,6 +101,13 @@ Public Class ExcelTestes
         Assert.Equal(0, oDados.LerDesconto("G1", "M1", "C1", "AN1").Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub BussolaComecaOsCodigosEmUm()
+        Confirmar({"C1", "", "", "SIM", "GA", "G1", "M1", "AN1", "", "", 0.1})
+
+        Assert.Equal("1", oDados.LerDesconto("G1", "M1", "C1", "AN1").Rows(0)("Codigo"))
+    End Sub
+
     ' Writes the rows under a heading row into a workbook, picks it in Bússola and confirms it.
     Private Sub Confirmar(ParamArray aLinhas()() As Object)
         Dim sFicheiro As String = NovoFicheiro("bussola.xlsx")
