@@ -108,6 +108,28 @@ Public Class ExcelTestes
         Assert.Equal("1", oDados.LerDesconto("G1", "M1", "C1", "AN1").Rows(0)("Codigo"))
     End Sub
 
+    <Fact>
+    Public Sub SemDocumentosOuComLivroVazioAvisa()
+        Using oForm As New FrmMapaOutlet, oRespostas As New Respostas
+            oForm.Show()
+            oForm.Tb_Venda.Text = ""
+            oForm.Bt_Excel.PerformClick()
+            Assert.Equal({"Doc's Venda/Compra incorretos!"}, oRespostas.Mensagens)
+        End Using
+
+        Dim sFicheiro As String = NovoFicheiro("vazio.xlsx")
+        Using oLivro As New NPOI.XSSF.UserModel.XSSFWorkbook, oFicheiro As New IO.FileStream(sFicheiro, IO.FileMode.Create)
+            oLivro.CreateSheet("Folha1")
+            oLivro.Write(oFicheiro)
+        End Using
+        Using oForm As New FrmBussola, oRespostas As New Respostas(sFicheiro)
+            oForm.Show()
+            oForm.Bt_Folder.PerformClick()
+            Assert.Equal({"Excel sem conteúdo!"}, oRespostas.Mensagens)
+            Assert.False(oForm.BtConf.Enabled)
+        End Using
+    End Sub
+
     ' Writes the rows under a heading row into a workbook, picks it in Bússola and confirms it.
     Private Sub Confirmar(ParamArray aLinhas()() As Object)
         Dim sFicheiro As String = NovoFicheiro("bussola.xlsx")

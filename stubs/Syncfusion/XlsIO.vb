@@ -86,16 +86,13 @@ Namespace Syncfusion.XlsIO
     End Class
 
     Public Class IWorksheet
-        Friend ReadOnly mFolha As ISheet
+        Private ReadOnly mFolha As ISheet
 
         Friend Sub New(ByVal oFolha As ISheet)
             mFolha = oFolha
         End Sub
 
-        Public Property Name As String
-            Get
-                Return mFolha.SheetName
-            End Get
+        Public WriteOnly Property Name As String
             Set(ByVal sNome As String)
                 mFolha.Workbook.SetSheetName(mFolha.Workbook.GetSheetIndex(mFolha), sNome)
             End Set
@@ -108,7 +105,7 @@ Namespace Syncfusion.XlsIO
             End Get
         End Property
 
-        ' From the first to the last row and column that hold a cell.
+        ' From the first to the last row and column that hold a cell; none on an empty sheet.
         Public ReadOnly Property UsedRange As IRange
             Get
                 Dim nPrimeira As Integer = Integer.MaxValue
@@ -120,7 +117,7 @@ Namespace Syncfusion.XlsIO
                         nUltima = Math.Max(nUltima, oLinha.LastCellNum - 1)
                     End If
                 Next
-                If nPrimeira > nUltima Then Return New IRange(mFolha, New CellRangeAddress(0, -1, 0, -1))
+                If nPrimeira > nUltima Then Return New IRange(mFolha, Nothing)
                 Return New IRange(mFolha, New CellRangeAddress(mFolha.FirstRowNum, mFolha.LastRowNum, nPrimeira, nUltima))
             End Get
         End Property
@@ -149,6 +146,7 @@ Namespace Syncfusion.XlsIO
         Public Function ExportDataTable(ByVal oIntervalo As IRange, ByVal nOpcoes As ExcelExportDataTableOptions) As DataTable
             Dim oEndereco As CellRangeAddress = oIntervalo.mEndereco
             Dim dtTabela As New DataTable
+            If oEndereco Is Nothing Then Return dtTabela
             For nC As Integer = oEndereco.FirstColumn To oEndereco.LastColumn
                 dtTabela.Columns.Add("Column" & (nC - oEndereco.FirstColumn + 1), GetType(Object))
             Next
