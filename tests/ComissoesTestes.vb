@@ -28,13 +28,13 @@ Public Class ComissoesTestes
         Next
     End Sub
 
-    ' Calcular on the receipts of March for the salespeople V1 to V2.
-    Private Function Calcular(ByVal oForm As FrmComissoes, ByVal oRespostas As Respostas) As DataTable
+    ' Calcular on the receipts of March for the salespeople V1 to sUltVend.
+    Private Function Calcular(ByVal oForm As FrmComissoes, ByVal oRespostas As Respostas, Optional ByVal sUltVend As String = "V2") As DataTable
         oForm.Show()
         oForm.dtp_PrData.Value = New Date(2026, 3, 1)
         oForm.dtp_UltData.Value = New Date(2026, 3, 31)
         oForm.Tb_PrVend.Text = "V1"
-        oForm.Tb_UltVend.Text = "V2"
+        oForm.Tb_UltVend.Text = sUltVend
         oForm.Tb_Rec.Text = "RC"
         oForm.Tb_PD.Text = "PD"
         oForm.Tb_Tol.Text = ""
@@ -81,17 +81,23 @@ Public Class ComissoesTestes
     End Sub
 
     <Fact>
-    Public Sub ExcelEscreveAGrelhaDebaixoDoTitulo()
+    Public Sub ExcelEscreveAGrelhaAgrupadaComTotaisDebaixoDoTitulo()
         Dim sFicheiro As String = NovoFicheiro("comissoes.xlsx")
         Using oForm As New FrmComissoes, oRespostas As New Respostas(sFicheiro)
-            Calcular(oForm, oRespostas)
+            Calcular(oForm, oRespostas, "V9")
             oForm.Bt_Excel.PerformClick()
         End Using
 
         Assert.Equal("Comissões", NPOI.SS.UserModel.WorkbookFactory.Create(sFicheiro).GetSheetName(0))
         Assert.Equal({"Data Rec.", "Id Doc", "Com Mrg"}, {"A8", "H8", "L8"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue))
-        Assert.Equal({"FT/2026/A/1", "FT/2026/A/2", "NC/2026/A/1"}, {"H9", "H10", "H11"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue))
+        Assert.Equal({"FT/2026/A/1", "FT/2026/A/2", "NC/2026/A/1", "FT/2026/A/3"}, {"H9", "H10", "H11", "H14"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue))
         Assert.Equal(7.5, Celula(sFicheiro, "L9").NumericCellValue)
-        Assert.Null(Celula(sFicheiro, "A12"))
+        ' Each salesperson's rows are followed by the totals of their receipt type and their own, and
+        ' the whole table's come last: Com Doc. and Com Mrg, V1's 10 + 0 - 10 and 7,5 + 0 - 10.
+        Assert.Equal({"Total Documento: RC/Recibo", "Total Vendedor: V1/Ana", "Total Documento: RC/Recibo", "Total Vendedor: V9/Zé", "Total Geral"},
+                     {"A12", "A13", "A15", "A16", "A17"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue))
+        ' The format {Sum:## ### ##0.00} keeps its spaces where there are no digits.
+        Assert.Equal({"0,00", "-2,50", "5,00", "5,00", "5,00", "2,50"}, {"J13", "L13", "J16", "L16", "J17", "L17"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue.Replace(" ", "")))
+        Assert.Null(Celula(sFicheiro, "A18"))
     End Sub
 End Class

@@ -2,7 +2,8 @@ Imports Syncfusion.Windows.Forms.Grid.Grouping
 Imports Syncfusion.XlsIO
 
 ' Stand-in for Syncfusion's grid-to-Excel converter, which cannot be had here: it writes the grid's
-' shown columns, a header row first and then its rows, through the XlsIO stand-in.
+' shown columns, a header row first and then its shown rows with their summary rows, through the
+' XlsIO stand-in.
 Namespace Syncfusion.GroupingGridExcelConverter
     Public Class ExcelExportingOptions
     End Class
@@ -13,7 +14,7 @@ Namespace Syncfusion.GroupingGridExcelConverter
         Public Sub ExportToExcel(ByVal oGrelha As GridGroupingControl, ByVal sFicheiro As String, ByVal oOpcoes As ExcelExportingOptions)
             Dim oDescritor As GridTableDescriptor = oGrelha.TableDescriptor
             Dim asColunas() As String = oDescritor.Columns.Select(Function(c) c.Name).Where(Function(s) oDescritor.VisibleColumns.Contains(s)).ToArray
-            Dim dtVista As DataTable = CType(oGrelha.DataSource, DataTable).DefaultView.ToTable(False, asColunas)
+            Dim dtVista As DataTable = oGrelha.Vista().DefaultView.ToTable(False, asColunas)
             For Each oColuna As DataColumn In dtVista.Columns
                 oColuna.ColumnName = oDescritor.Columns(oColuna.ColumnName).HeaderText
             Next

@@ -1,9 +1,10 @@
 Imports Syncfusion.Windows.Forms.Grid
 
 ' Stand-in for Syncfusion's grouping grid, which cannot be had here: a DataGridView that shows the
-' rows of its DataSource with the header text, width and format that TableDescriptor gives each
-' column, and hides the columns removed from VisibleColumns. Grouping, summary rows and the filter
-' bar are not rebuilt: their settings are kept and go unused.
+' rows of its DataSource grouped by GroupedColumns, each group followed by its summary rows, with the
+' header text, width and format that TableDescriptor gives each column, and hides the columns
+' removed from VisibleColumns. Group captions, expanding and collapsing, sorting and the filter bar
+' are not rebuilt: their settings are kept and go unused.
 Namespace Syncfusion.Windows.Forms.Grid
     Public Enum GridHorizontalAlignment
         Left
@@ -56,18 +57,26 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         Public ReadOnly Property TableModel As New GridTableModel
         Public ReadOnly Property TableDescriptor As New GridTableDescriptor
 
+        Private mFonte As DataTable
+        Private mLarguraTitulos As Integer
+
+        ' The table of records; the grid shows Vista, laid out at the next paint.
         Public Shadows Property DataSource As Object
             Get
-                Return MyBase.DataSource
+                Return mFonte
             End Get
             Set(ByVal oFonte As Object)
-                TableDescriptor.Ler(CType(oFonte, DataTable))
-                MyBase.DataSource = oFonte
+                mFonte = CType(oFonte, DataTable)
+                mLarguraTitulos = 0
+                TableDescriptor.Ler(mFonte)
+                MyBase.DataSource = Nothing
             End Set
         End Property
 
-        ' Before each paint the columns take what their descriptors say.
+        ' Before each paint the rows are laid out once for a new source and the columns take what
+        ' their descriptors say.
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If MyBase.DataSource Is Nothing AndAlso mFonte IsNot Nothing Then MyBase.DataSource = Vista()
             If [ReadOnly] = TableDescriptor.AllowEdit Then [ReadOnly] = Not TableDescriptor.AllowEdit
             If AllowUserToAddRows <> TableDescriptor.AllowNew Then AllowUserToAddRows = TableDescriptor.AllowNew
             If AllowUserToDeleteRows <> TableDescriptor.AllowRemove Then AllowUserToDeleteRows = TableDescriptor.AllowRemove
@@ -75,14 +84,64 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Dim oDescritor As GridColumnDescriptor = TableDescriptor.Columns(oColuna.DataPropertyName)
                 Dim bVisivel As Boolean = TableDescriptor.VisibleColumns.Contains(oDescritor.Name)
                 If oColuna.HeaderText <> oDescritor.HeaderText Then oColuna.HeaderText = oDescritor.HeaderText
-                If oColuna.Width <> oDescritor.Width Then oColuna.Width = oDescritor.Width
+                ' The column of the summary rows' captions is as wide as the longest of them.
+                Dim nLargura As Integer = If(mLarguraTitulos > oDescritor.Width AndAlso oDescritor.Name = ColunaTitulo(), mLarguraTitulos, oDescritor.Width)
+                If oColuna.Width <> nLargura Then oColuna.Width = nLargura
                 If oColuna.DefaultCellStyle.Format <> oDescritor.Appearance.AnyRecordFieldCell.Format Then
                     oColuna.DefaultCellStyle.Format = oDescritor.Appearance.AnyRecordFieldCell.Format
                 End If
                 If oColuna.Visible <> bVisivel Then oColuna.Visible = bVisivel
+                If oColuna.SortMode <> DataGridViewColumnSortMode.NotSortable Then oColuna.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
             MyBase.OnPaint(e)
         End Sub
+
+        ' What the grid shows: the records, grouped and followed by their groups' summary rows, and
+        ' the summary rows of the whole table at the end. Its columns take any value, so that a
+        ' summary row holds its caption and its formatted sums.
+        Friend Function Vista() As DataTable
+            Dim dtVista As New DataTable
+            For Each oColuna As DataColumn In mFonte.Columns
+                dtVista.Columns.Add(oColuna.ColumnName, GetType(Object))
+            Next
+            Agrupar(dtVista, New Syncfusion.Grouping.Group With {.Name = mFonte.TableName}, mFonte.Rows.Cast(Of DataRow), 0)
+            Return dtVista
+        End Function
+
+        ' Adds a group's records, or its subgroups by the next grouped column in the order of their
+        ' keys, then a row for each summary row descriptor: the sum of each summary column in its
+        ' format, and in the first shown cell the caption that QueryCellStyleInfo gives.
+        Private Sub Agrupar(ByVal dtVista As DataTable, ByVal oGrupo As Syncfusion.Grouping.Group, ByVal aoLinhas As IEnumerable(Of DataRow), ByVal nNivel As Integer)
+            oGrupo.Records.AddRange(aoLinhas.Select(Function(r) New GridRecord With {.Linha = r}))
+            If nNivel < TableDescriptor.GroupedColumns.Count Then
+                Dim sColuna As String = TableDescriptor.GroupedColumns(nNivel)
+                For Each aoSubgrupo In aoLinhas.GroupBy(Function(r) Convert.ToString(r(sColuna))).OrderBy(Function(g) g.Key)
+                    Agrupar(dtVista, New Syncfusion.Grouping.Group With {.Name = sColuna}, aoSubgrupo, nNivel + 1)
+                Next
+            Else
+                For Each oLinha As DataRow In aoLinhas
+                    dtVista.Rows.Add(oLinha.ItemArray)
+                Next
+            End If
+            For Each oResumo As GridSummaryRowDescriptor In TableDescriptor.SummaryRows
+                Dim oTotal As DataRow = dtVista.Rows.Add()
+                For Each oColuna As GridSummaryColumnDescriptor In oResumo.SummaryColumns
+                    Dim dSoma As Double = aoLinhas.Where(Function(r) Not IsDBNull(r(oColuna.DataMember))).Sum(Function(r) CDbl(r(oColuna.DataMember)))
+                    oTotal(oColuna.DataMember) = String.Format(oColuna.Format.Replace("{Sum:", "{0:"), dSoma)
+                Next
+                Dim oArgumentos As New GridTableCellStyleInfoEventArgs(DBNull.Value)
+                oArgumentos.TableCellIdentity.TableCellType = 49
+                oArgumentos.TableCellIdentity.DisplayElement.ParentGroup = oGrupo
+                RaiseEvent QueryCellStyleInfo(Me, oArgumentos)
+                oTotal(ColunaTitulo()) = oArgumentos.Style.CellValue
+                mLarguraTitulos = Math.Max(mLarguraTitulos, TextRenderer.MeasureText(Convert.ToString(oTotal(ColunaTitulo())), Font).Width + 8)
+            Next
+        End Sub
+
+        ' The first shown column, where a summary row's caption goes.
+        Private Function ColunaTitulo() As String
+            Return TableDescriptor.Columns.First(Function(c) TableDescriptor.VisibleColumns.Contains(c.Name)).Name
+        End Function
 
         ' Each cell drawn raises QueryCellStyleInfo, whose handlers may change the value shown.
         Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
@@ -109,7 +168,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         Public Property TableCellIdentity As GridTableCellIdentity
     End Class
 
-    ' The stand-in draws record cells only, with no group or summary elements around them.
+    ' A summary row's caption cell is of type 49, its element's ParentGroup the group it sums.
     Public Class GridTableCellIdentity
         Public Property TableCellType As Integer
         Public Property DisplayElement As New Syncfusion.Grouping.Element
