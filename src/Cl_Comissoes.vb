@@ -254,7 +254,7 @@ Public Class Cl_Comissoes
         objDados = Nothing
 
 
-        Return True
+        Return bRet
     End Function
 
     Public Function LerComissoes_Imp(iAno As Short, iMesI As Short, iMesF As Short, sVendI As String, sVendF As String, bOrdem As Boolean) As DataTable
@@ -263,23 +263,23 @@ Public Class Cl_Comissoes
         Dim objDados As Geral.AcessoDados
 
 
-        sSql = " Select cast(Anoproc as nvarchar(4))+'/'+substring('00'+cast(mesproc as nvarchar(2)),2,2) as Periodo,Vendedor+'/'+v.Nome as Comercial,DocLiquidado, DataDocLiquidado, DataVenc, ValorDocumentoLiq, DocRecibo, DataRecebimento, ValorRecebimento, "
+        sSql = " Select cast(Anoproc as nvarchar(4))+'/'+right('00'+cast(mesproc as nvarchar(2)),2) as Periodo,Vendedor+'/'+v.Nome as Comercial,DocLiquidado, DataDocLiquidado, DataVenc, ValorDocumentoLiq, DocRecibo, DataRecebimento, ValorRecebimento, "
         sSql &= " Margem, Grupo, ValorGrupo, ValorBaseComissao, ComCorrigida, Vendedor+'/'+v.Nome as Comer,"
         sSql &= " ValorCom, ValorPagar "
         sSql &= " From isi_COM_ComissoesCalculadas  "
         sSql &= " left outer Join Vendedor as v ON v.Codigo=Vendedor"
         sSql &= " where AnoProc=" & iAno & " and MesProc>=" & iMesI & " and MesProc<=" & iMesF & " and Vendedor>='" & TextoSql(sVendI) & "' and Vendedor<='" & TextoSql(sVendF) & "'  and Especial<=1"
         sSql &= " Union All "
-        sSql &= " Select cast(Anoproc as nvarchar(4))+'/'+substring('00'+cast(mesproc as nvarchar(2)),2,2) as Periodo,Vendedor as Comercial,DocLiquidado, DataDocLiquidado, DataVenc, ValorDocumentoLiq, DocRecibo, DataRecebimento, ValorRecebimento, "
+        sSql &= " Select cast(Anoproc as nvarchar(4))+'/'+right('00'+cast(mesproc as nvarchar(2)),2) as Periodo,Vendedor as Comercial,DocLiquidado, DataDocLiquidado, DataVenc, ValorDocumentoLiq, DocRecibo, DataRecebimento, ValorRecebimento, "
         sSql &= " Margem, Grupo, ValorGrupo, ValorBaseComissao, ComCorrigida,Vendedor as Comer, "
         sSql &= " ValorCom, ValorPagar "
         sSql &= " From isi_COM_ComissoesCalculadas  "
         sSql &= " where AnoProc=" & iAno & " and MesProc>=" & iMesI & " and MesProc<=" & iMesF & " and Vendedor>='" & TextoSql(sVendI) & "' and Vendedor<='" & TextoSql(sVendF) & "'  and Especial=2"
 
         If bOrdem Then
-            sSql &= " order by cast(Anoproc as nvarchar(4))+'/'+substring('00'+cast(mesproc as nvarchar(2)),2,2),Comercial,DataRecebimento "
+            sSql &= " order by Periodo,Comercial,DataRecebimento "
         Else
-            sSql &= " order by cast(Anoproc as nvarchar(4))+'/'+substring('00'+cast(mesproc as nvarchar(2)),2,2),DocRecibo,DataRecebimento "
+            sSql &= " order by Periodo,DocRecibo,DataRecebimento "
         End If
 
         objDados = New Geral.AcessoDados

@@ -344,7 +344,7 @@ Public Class Cl_Dados
         sSql = sSql & " From DOCGCCAB As c"
         sSql = sSql & "  inner Join DocgcLin as l ON l.TPDOCUM =c.TPDOC  And l.ANO=c.Ano And l.SERIE =c.SERIE  And l.NNUMDOC =c.NNUMDOC "
         sSql = sSql & " inner Join CLIENTES as cl ON cl.CODIGO=c.TERCEIRO "
-        sSql = sSql & " Left outer join VENDEDOR as v ON v.CODIGO =c.TERCEIRO "
+        sSql = sSql & " Left outer join VENDEDOR as v ON v.CODIGO =c.VENDEDOR "
         sSql = sSql & " inner Join ARTIGOS as a ON a.CODIGO=l.ARTIGO "
         sSql = sSql & " where c.nvias <> -1 And c.AREAG = 2 "
         sSql = sSql & " And a.ARTOUDES =0 And l.ARTIGO >'' "

@@ -96,20 +96,22 @@ Public Class FrmBussola
         Dim xlWorkBookExcel As Syncfusion.XlsIO.IWorkbook
         Dim xlWorksheet As Syncfusion.XlsIO.IWorksheet
         xlAppExcel = xlApp.Excel
-        xlWorkBookExcel = xlAppExcel.Workbooks.Open(sFile)
-        xlWorksheet = xlWorkBookExcel.Worksheets(0)
-        ' Only the first worksheet's used range is read, with formulas exported as their computed
-        ' values.
-        dtExcel = xlWorksheet.ExportDataTable(xlWorksheet.UsedRange, Syncfusion.XlsIO.ExcelExportDataTableOptions.ComputedFormulaValues)
-        xlWorkBookExcel.Close()
-        ' Closing without saving must not make Dispose throw.
-        xlApp.ThrowNotSavedOnDestroy = False
-        xlApp.Dispose()
+        Try
+            xlWorkBookExcel = xlAppExcel.Workbooks.Open(sFile)
+            xlWorksheet = xlWorkBookExcel.Worksheets(0)
+            ' Only the first worksheet's used range is read, with formulas exported as their computed
+            ' values.
+            dtExcel = xlWorksheet.ExportDataTable(xlWorksheet.UsedRange, Syncfusion.XlsIO.ExcelExportDataTableOptions.ComputedFormulaValues)
+            xlWorkBookExcel.Close()
+        Finally
+            ' Closing without saving must not make Dispose throw.
+            xlApp.ThrowNotSavedOnDestroy = False
+            xlApp.Dispose()
+        End Try
     End Sub
 
     Sub TrataExcel()
-        ' Short caps the counter at 32767, so a longer sheet throws an overflow.
-        Dim prcAtu As Short = 0
+        Dim prcAtu As Integer = 0
         ' Columns: 0 customer, 3 "SIM" flag, 4 action, 5 to 7 group, model and area, 8 salesperson
         ' name, 9 company group, 10 discount.
         For Each rowExcel As DataRow In dtExcel.Rows
@@ -117,8 +119,9 @@ Public Class FrmBussola
             ' The first row of the table is skipped.
             If prcAtu > 1 Then
                 If Not IsDBNull(rowExcel.Item(0)) Then
-                    ' UCase makes the flag case-insensitive, so "sim" also counts.
-                    If UCase(rowExcel.Item(3)) = "SIM" Then
+                    ' UCase makes the flag case-insensitive, so "sim" also counts; an empty cell
+                    ' does not.
+                    If UCase(TransformaEmString(rowExcel.Item(3))) = "SIM" Then
                         Select Case rowExcel.Item(4)
 
                             Case "V"

@@ -338,10 +338,11 @@ Public Class FrmClassArtigos
             If sFicheiro <> "" Then
                 Call GravaExcel(sFicheiro, dtmyDt)
                 ' This opens the saved workbook with the program registered for its extension.
-                System.Diagnostics.Process.Start(sFicheiro, CStr(1))
+                System.Diagnostics.Process.Start(sFicheiro)
             End If
-            ' After an export the filters are reset to their defaults. When there is no data, they
-            ' are kept so the user can adjust them.
+            ' After the dialog, whether a file was written or not, the filters are reset to their
+            ' defaults, as in Mapa Outlet. When there is no data, they are kept so the user can
+            ' adjust them.
             Call Bt_cancelar_Click(sender, e)
         Else
             MsgBox("Não existe informação para as condições solicitadas!", MsgBoxStyle.Information, "Consultas iBD")
@@ -554,7 +555,7 @@ Public Class FrmClassArtigos
         worksheet.Range("K" & nLinha & ":K" & nNumLinE).NumberFormat = "### ##0;-### ##0;;@"
         worksheet.Range("K" & nLinha & ":K" & nNumLinE).ColumnWidth = 12
         '' NoDiasAtraso
-        worksheet.Range("L" & nLinha & ":L" & nNumLinE).NumberFormat = " ###c##0;-### ##0;;@"
+        worksheet.Range("L" & nLinha & ":L" & nNumLinE).NumberFormat = "### ##0;-### ##0;;@"
         worksheet.Range("L" & nLinha & ":L" & nNumLinE).ColumnWidth = 12
         '' QuantPendntes
         worksheet.Range("M" & nLinha & ":M" & nNumLinE).NumberFormat = "### ##0.00;-### ##0.00;;@"

@@ -722,15 +722,15 @@ Public Class FrmComissoes
         Dim FLG As Boolean = True
 
         sFile = OpenFile_Excel()
-        ' The chosen extension is kept only when the whole path has exactly one dot and ends in
-        ' xls or xlsx. Any other path gets .xlsx added.
+        ' The text after the last dot decides the extension: xls or xlsx is kept, and any other
+        ' path gets .xlsx added.
         stemp = Split(sFile, ".")
 
         ' Cancelling the dialog returns Nothing, which compares equal to "" here, so nothing is
         ' exported.
         If sFile <> "" Then
-            If UBound(stemp) = 1 Then
-                If UCase(stemp(1)) = "XLS" Or UCase(stemp(1)) = "XLSX" Then
+            If UBound(stemp) >= 1 Then
+                If UCase(stemp(UBound(stemp))) = "XLS" Or UCase(stemp(UBound(stemp))) = "XLSX" Then
                 Else
                     sFile = sFile & ".xlsx"
                 End If
@@ -800,7 +800,7 @@ Public Class FrmComissoes
                     ' Saves over the file just exported, then opens it with the program associated
                     ' with its extension.
                     hssfworkbook.SaveAs(sFile)
-                    System.Diagnostics.Process.Start(sFile, 1)
+                    System.Diagnostics.Process.Start(sFile)
                 End Using
             End If
         Catch ex As Exception

@@ -255,7 +255,7 @@ Public Class FrmMapaOutlet
             If dtExcel.Rows.Count > 0 Then
                 Call GravaExcel(sFicheiroExcel, Tb_Grupo.Text)
                 ' Opens the saved file with the program Windows associates with its extension.
-                Process.Start(sFicheiroExcel, CStr(1))
+                Process.Start(sFicheiroExcel)
             Else
                 MsgBox("Não existem linhas para as condições solicitadas!", MsgBoxStyle.Information, "Consultas iBD")
             End If
@@ -320,10 +320,10 @@ Public Class FrmMapaOutlet
 
         For nI = 0 To UBound(sTemp)
             If sTemp(nI) > "" Then
-                sWhere = sWhere & "c.Tpdoc= '" & Replace(sTemp(nI), "'", "''") & "' "
-                If nI <> UBound(sTemp) Then
+                If sWhere > "" Then
                     sWhere = sWhere & " OR "
                 End If
+                sWhere = sWhere & "c.Tpdoc= '" & Replace(sTemp(nI), "'", "''") & "' "
 
             End If
         Next

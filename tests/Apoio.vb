@@ -59,9 +59,9 @@ Module Apoio
         Inserir("DocGCLin", New Object() {"TpDocum", sTpDoc, "Serie", "A", "Ano", 2026, "NNumDoc", nNumero, "NumLinha", nLinha, "Artigo", sArtigo}.Concat(aCampos).ToArray)
     End Sub
 
-    ' A file for a report, in a new folder whose path has no dot.
+    ' A file for a report, in a new folder whose name has a dot, as a user's folder may.
     Public Function NovoFicheiro(ByVal sNome As String) As String
-        Dim sPasta As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))
+        Dim sPasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "pasta." & Guid.NewGuid.ToString("N"))
         IO.Directory.CreateDirectory(sPasta)
         Return IO.Path.Combine(sPasta, sNome)
     End Function

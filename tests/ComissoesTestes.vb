@@ -100,4 +100,20 @@ Public Class ComissoesTestes
         Assert.Equal({"0,00", "-2,50", "5,00", "5,00", "5,00", "2,50"}, {"J13", "L13", "J16", "L16", "J17", "L17"}.Select(Function(s) Celula(sFicheiro, s).StringCellValue.Replace(" ", "")))
         Assert.Null(Celula(sFicheiro, "A18"))
     End Sub
+
+    <Fact>
+    Public Sub ComissoesCalculadasPorMesLidasEApagadas()
+        Limpar("isi_COM_ComissoesCalculadas")
+        For Each nMes As Integer In {10, 9}
+            Inserir("isi_COM_ComissoesCalculadas", "AnoProc", 2026, "MesProc", nMes, "Vendedor", "V1", "Especial", 0)
+        Next
+        Dim oComiss As New Cl_Comissoes
+
+        Assert.Equal({"2026/09", "2026/10"}, oComiss.LerComissoes_Imp(2026, 1, 12, "V1", "V9", True).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Periodo"))))
+        Assert.True(oComiss.ApagarComissoesCalculadas(9, 10, "2026"))
+        Assert.Equal(0, oComiss.LerComCalculadas().Rows.Count)
+        ' A delete that fails, here in a database without the table, says so.
+        mySession.ConnectionString &= ";Database=information_schema"
+        Assert.False(oComiss.ApagarComissoesCalculadas(9, 10, "2026"))
+    End Sub
 End Class

@@ -25,7 +25,8 @@ Public Class ExcelTestes
         Using oForm As New FrmMapaOutlet, oRespostas As New Respostas(sFicheiro)
             oForm.Show()
             oForm.Tb_Venda.Text = "FT"
-            oForm.Tb_Compra.Text = "FC"
+            ' A list may end with a comma.
+            oForm.Tb_Compra.Text = "FC,"
             oForm.Tb_Grupo.Text = "G1"
             oForm.Tb_Clientes.Text = "C2"
             oForm.Cb_Excluir.Checked = True
@@ -44,11 +45,12 @@ Public Class ExcelTestes
     <Fact>
     Public Sub ClassificacaoContaOsDiasEOsDocumentos()
         Inserir("Clientes", "Codigo", "C1", "Nome", "Cliente Um")
+        Inserir("Vendedor", "Codigo", "V1", "Nome", "Ana")
         For Each sArtigo As String In {"A1", "A2", "A3"}
             Inserir("Artigos", "Codigo", sArtigo, "Nome", "Artigo " & sArtigo, "ArtOuDes", 0)
         Next
         Dim dEncomenda As New Date(2026, 1, 10)
-        Cabecalho("ENC", 1, dEncomenda, "AreaG", 2, "Terceiro", "C1")
+        Cabecalho("ENC", 1, dEncomenda, "AreaG", 2, "Terceiro", "C1", "Vendedor", "V1")
         ' A1 satisfied by a delivery 7 days later, A2 satisfied with no document, A3 pending.
         Linha("ENC", 1, 1, "A1", "Quant", 0, "QtdOrig", 3)
         Linha("ENC", 1, 2, "A2", "Quant", 0, "QtdOrig", 3)
@@ -65,10 +67,12 @@ Public Class ExcelTestes
         End Using
 
         Assert.Equal({"IdDoc", "No Docs"}, {Celula(sFicheiro, "A8").StringCellValue, Celula(sFicheiro, "N8").StringCellValue})
+        Assert.Equal("Ana", Celula(sFicheiro, "C9").StringCellValue)
         Assert.Equal({"ENC/2026/A/1/1", "ENC/2026/A/1/2", "ENC/2026/A/1/3"},
                      {Celula(sFicheiro, "A9").StringCellValue, Celula(sFicheiro, "A10").StringCellValue, Celula(sFicheiro, "A11").StringCellValue})
         Assert.Equal({7, 9999, 0}, {Celula(sFicheiro, "K9").NumericCellValue, Celula(sFicheiro, "K10").NumericCellValue, Celula(sFicheiro, "K11").NumericCellValue})
         Assert.Equal({0, 0, (Today - dEncomenda).Days}, {Celula(sFicheiro, "L9").NumericCellValue, Celula(sFicheiro, "L10").NumericCellValue, Celula(sFicheiro, "L11").NumericCellValue})
+        Assert.Equal("### ##0;-### ##0;;@", Celula(sFicheiro, "L9").CellStyle.GetDataFormatString())
         Assert.Equal({1, 0, 0}, {Celula(sFicheiro, "N9").NumericCellValue, Celula(sFicheiro, "N10").NumericCellValue, Celula(sFicheiro, "N11").NumericCellValue})
     End Sub
 
@@ -86,6 +90,7 @@ Public Class ExcelTestes
         Confirmar({"C1", "", "", "SIM", "V", "", "", "", "ANA"},
                   {"C1", "", "", "sim", "GC", "", "", "", "", "Grupo Norte"},
                   {"C1", "", "", "SIM", "GA", "[G1]", "M1", "AN1", "", "", 0.15},
+                  {"C2", "", "", "", "V", "", "", "", "ANA"},
                   {"C2", "", "", "NAO", "V", "", "", "", "ANA"})
         Dim oCliente As DataRow = oDados.LerCliente("C1").Rows(0)
         Assert.Equal({"V1", "V1", "GE1"}, {oCliente("Vendedor"), oCliente("GesCnt"), oCliente("Grupo_Empresa")})
