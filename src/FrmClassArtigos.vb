@@ -72,7 +72,7 @@ Public Class FrmClassArtigos
         myArtigo = oLista.Artigos
         ' A list that returns empty or Nothing counts as no choice and leaves the box unchanged.
         If myArtigo > "" Then
-            Tb_PrArtigo.Text = myArtigo.ToString
+            Tb_PrArtigo.Text = myArtigo
             Tb_PrArtigo.Select()
             ' Tabbing out moves focus on and raises the box's Validating handler where there is
             ' one.
@@ -89,7 +89,7 @@ Public Class FrmClassArtigos
 
         myArtigo = oLista.Artigos
         If myArtigo > "" Then
-            Tb_UltArtigo.Text = myArtigo.ToString
+            Tb_UltArtigo.Text = myArtigo
             Tb_UltArtigo.Select()
             System.Windows.Forms.SendKeys.Send("{TAB}")
         Else
@@ -124,7 +124,7 @@ Public Class FrmClassArtigos
 
         myGrupo = oLista.Grupos
         If myGrupo > "" Then
-            Tb_Grupo.Text = myGrupo.ToString
+            Tb_Grupo.Text = myGrupo
             Tb_Grupo.Select()
             bValidar = True
             System.Windows.Forms.SendKeys.Send("{TAB}")
@@ -176,9 +176,9 @@ Public Class FrmClassArtigos
         Dim myFamilia As String = String.Empty
 
         ' Families are listed for whatever group text is present, including an empty one.
-        myFamilia = oLista.Familias(Tb_Grupo.Text.ToString)
+        myFamilia = oLista.Familias(Tb_Grupo.Text)
         If myFamilia > "" Then
-            Tb_Fam.Text = myFamilia.ToString
+            Tb_Fam.Text = myFamilia
             Tb_Fam.Select()
             System.Windows.Forms.SendKeys.Send("{TAB}")
         Else
@@ -206,7 +206,7 @@ Public Class FrmClassArtigos
         Else
             ' The family is checked together with the current group, so the same family code can
             ' fail under another group.
-            iResp = bTestar.Familia(Tb_Grupo.Text.ToString, Tb_Fam.Text.ToString)
+            iResp = bTestar.Familia(Tb_Grupo.Text, Tb_Fam.Text)
             If iResp(0) = "0" Then
                 e.Cancel = True
                 MsgBox("A Família indicada não existe!", MsgBoxStyle.Information, "Consultas iBD")
@@ -224,9 +224,9 @@ Public Class FrmClassArtigos
         Dim oLista As New Cl_Listas
         Dim mySubFamilia As String = String.Empty
 
-        mySubFamilia = oLista.SubFamilias(Tb_Grupo.Text.ToString, Tb_Fam.Text.ToString)
+        mySubFamilia = oLista.SubFamilias(Tb_Grupo.Text, Tb_Fam.Text)
         If mySubFamilia > "" Then
-            Tb_SubFam.Text = mySubFamilia.ToString
+            Tb_SubFam.Text = mySubFamilia
             Tb_SubFam.Select()
             System.Windows.Forms.SendKeys.Send("{TAB}")
         Else
@@ -241,7 +241,7 @@ Public Class FrmClassArtigos
 
         If Trim(Tb_SubFam.Text) = "" Then
         Else
-            iResp = bTestar.SubFamilia(Tb_Grupo.Text.ToString, Tb_Fam.Text.ToString, Tb_SubFam.Text.ToString)
+            iResp = bTestar.SubFamilia(Tb_Grupo.Text, Tb_Fam.Text, Tb_SubFam.Text)
 
             If iResp(0) = "0" Then
                 e.Cancel = True
@@ -436,8 +436,6 @@ Public Class FrmClassArtigos
         Dim motorExcel As IApplication
         Dim nNumLinE As Long
         Dim nLinha As Short
-        Dim oRange As IRange
-        Dim sFilename As String = ""
 
         motorExcel = ExcelEngine.Excel
         ' Create primary Workbook with one worksheet  

@@ -87,7 +87,7 @@ Public Class FrmComissoes
         ' An empty choice leaves the field unchanged. A choice fills it and moves focus on with a
         ' Tab.
         If Escolhido > "" Then
-            Tb_PrVend.Text = Escolhido.ToString
+            Tb_PrVend.Text = Escolhido
             Tb_PrVend.Select()
             SendKeys.Send("{TAB}")
         Else
@@ -102,7 +102,7 @@ Public Class FrmComissoes
         Escolhido = oListar.Vendedores()
 
         If Escolhido > "" Then
-            Tb_UltVend.Text = Escolhido.ToString
+            Tb_UltVend.Text = Escolhido
             Tb_UltVend.Select()
             SendKeys.Send("{TAB}")
         Else
@@ -138,7 +138,6 @@ Public Class FrmComissoes
         Dim dtRecLin As DataTable
         Dim dtFat As DataTable
         Dim dtMrg As DataTable
-        Dim dtTemp As New DataTable
         Dim dValorRec As Decimal
         Dim sCom As String
         Dim sDataI As String
@@ -715,11 +714,8 @@ Public Class FrmComissoes
 #End Region
 #Region "Exportar Excel"
     Private Sub Bt_Excel_Click(sender As Object, e As EventArgs) Handles Bt_Excel.Click
-        '   Preciso definir uma nova Datatable adicionando as Colunas, Totais , etc..
         Dim sFile As String
         Dim stemp() As String
-        Dim dt As New DataTable
-        Dim FLG As Boolean = True
 
         sFile = OpenFile_Excel()
         ' The text after the last dot decides the extension: xls or xlsx is kept, and any other

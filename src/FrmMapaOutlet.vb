@@ -57,11 +57,11 @@ Public Class FrmMapaOutlet
             .FicheiroIni = Percurso
         }
         '#Verifica se os valores de ligação estão presentes
-        If Not System.IO.File.Exists(Variaveis.mySession.FicheiroIni.ToString) Then
+        If Not System.IO.File.Exists(Variaveis.mySession.FicheiroIni) Then
             Dim oBaseDados As New Geral.Base
             ' If the connection setup fails, End terminates the whole application, not just this
             ' form.
-            If Not oBaseDados.Ligacaodados_Criar(Variaveis.mySession.FicheiroIni.ToString) Then
+            If Not oBaseDados.Ligacaodados_Criar(Variaveis.mySession.FicheiroIni) Then
                 oBaseDados = Nothing
                 End
             End If
@@ -70,7 +70,7 @@ Public Class FrmMapaOutlet
             ' is missing.
             If oIni.Ler("SQL", "Servidor", False) = "" Or oIni.Ler("Sql", "Username", False) = "" Or oIni.Ler("Sql", "Password", False) = "" Or oIni.Ler("Sql", "Empresa", False) = "" Then
                 Dim oBaseDados As New Geral.Base
-                If Not oBaseDados.Ligacaodados_Criar(Variaveis.mySession.FicheiroIni.ToString) Then
+                If Not oBaseDados.Ligacaodados_Criar(Variaveis.mySession.FicheiroIni) Then
                     oBaseDados = Nothing
                     End
 
@@ -78,7 +78,7 @@ Public Class FrmMapaOutlet
             End If
         End If
         Dim oBase2 As New Geral.Base
-        If oBase2.LigacaoBaseDados(ConnectionString, ServerName, SqlUser, SqlPassword, sDatabaseName, Variaveis.mySession.FicheiroIni.ToString) Then
+        If oBase2.LigacaoBaseDados(ConnectionString, ServerName, SqlUser, SqlPassword, sDatabaseName, Variaveis.mySession.FicheiroIni) Then
             With Variaveis.mySession
                 .ConnectionString = ConnectionString
                 .Servidor = ServerName.ToString
@@ -92,7 +92,6 @@ Public Class FrmMapaOutlet
         oBase2 = Nothing
         Dim oSistema As New Geral.Sistema
         oSistema = Nothing
-        oBase2 = Nothing
         sPercurso = Percurso
     End Sub
 
@@ -113,7 +112,7 @@ Public Class FrmMapaOutlet
         Dim oListagem As New Cl_Listas
         Dim sGrupo As String = oListagem.Grupos
         If sGrupo > "" Then
-            Tb_Grupo.Text = sGrupo.ToString
+            Tb_Grupo.Text = sGrupo
             Tb_Grupo.Select()
             ' The TAB moves focus off Tb_Grupo so Validating checks the picked group. Validating
             ' clears bValidar again.
@@ -293,7 +292,6 @@ Public Class FrmMapaOutlet
         ' dtExcel is always assigned here. An empty result still gives a table with the query's
         ' columns, so the caller can test Rows.Count.
         If dtTemp.Rows.Count > 0 Then
-            dtExcel = dtTemp.Clone
             dtExcel = dtTemp.Copy
 
         Else
