@@ -149,12 +149,12 @@ Public Class FrmClassArtigos
     ''' only checked against the group present when they were chosen.
     ''' </summary>
     Private Sub Tb_Grupo_Validating(sender As Object, e As CancelEventArgs) Handles Tb_Grupo.Validating
-        Dim bTestar As New Cl_Validacoes
-        Dim iResp As List(Of String)
+        Dim oValida As New Cl_Validacoes
+        Dim aRetorno As List(Of String)
 
         If Trim(Tb_Grupo.Text) > "" Then
-            iResp = bTestar.Grupo(Tb_Grupo.Text)
-            If iResp(0) = "0" Then
+            aRetorno = oValida.Grupo(Tb_Grupo.Text)
+            If aRetorno(0) = "0" Then
                 ' Cancel keeps focus in the box. The text is cleared first, so the next attempt to
                 ' leave it passes the empty-text check.
                 e.Cancel = True
@@ -199,15 +199,15 @@ Public Class FrmClassArtigos
     End Sub
 
     Private Sub Tb_Fam_Validating(sender As Object, e As CancelEventArgs) Handles Tb_Fam.Validating
-        Dim bTestar As New Cl_Validacoes
-        Dim iResp As List(Of String)
+        Dim oValida As New Cl_Validacoes
+        Dim aRetorno As List(Of String)
 
         If Trim(Tb_Fam.Text) = "" Then
         Else
             ' The family is checked together with the current group, so the same family code can
             ' fail under another group.
-            iResp = bTestar.Familia(Tb_Grupo.Text, Tb_Fam.Text)
-            If iResp(0) = "0" Then
+            aRetorno = oValida.Familia(Tb_Grupo.Text, Tb_Fam.Text)
+            If aRetorno(0) = "0" Then
                 e.Cancel = True
                 MsgBox("A Família indicada não existe!", MsgBoxStyle.Information, "Consultas iBD")
                 Tb_Fam.Text = ""
@@ -236,14 +236,14 @@ Public Class FrmClassArtigos
     End Sub
 
     Private Sub Tb_SubFam_Validating(sender As Object, e As CancelEventArgs) Handles Tb_SubFam.Validating
-        Dim bTestar As New Cl_Validacoes
-        Dim iResp As List(Of String)
+        Dim oValida As New Cl_Validacoes
+        Dim aRetorno As List(Of String)
 
         If Trim(Tb_SubFam.Text) = "" Then
         Else
-            iResp = bTestar.SubFamilia(Tb_Grupo.Text, Tb_Fam.Text, Tb_SubFam.Text)
+            aRetorno = oValida.SubFamilia(Tb_Grupo.Text, Tb_Fam.Text, Tb_SubFam.Text)
 
-            If iResp(0) = "0" Then
+            If aRetorno(0) = "0" Then
                 e.Cancel = True
                 MsgBox("A SubFamília indicada não existe!", MsgBoxStyle.Information, "Consultas iBD")
                 Tb_SubFam.Text = ""
@@ -266,11 +266,11 @@ Public Class FrmClassArtigos
 
     Private Sub Bt_Class_Click(sender As Object, e As EventArgs) Handles Bt_Class.Click
         Dim oLista As New Cl_Listas
-        Dim [myClass] As String = String.Empty
+        Dim myClasse As String = String.Empty
 
-        [myClass] = oLista.ClassArtigos
-        If [myClass] > "" Then
-            Tb_Class.Text = [myClass].ToString
+        myClasse = oLista.ClassArtigos
+        If myClasse > "" Then
+            Tb_Class.Text = myClasse
             Tb_Class.Select()
             bValidar = True
             System.Windows.Forms.SendKeys.Send("{TAB}")
@@ -291,12 +291,12 @@ Public Class FrmClassArtigos
     End Sub
 
     Private Sub Tb_Class_Validating(sender As Object, e As CancelEventArgs) Handles Tb_Class.Validating
-        Dim bTestar As New Cl_Validacoes
-        Dim iResp As List(Of String)
+        Dim oValida As New Cl_Validacoes
+        Dim aRetorno As List(Of String)
 
         If Trim(Tb_Class.Text) > "" Then
-            iResp = bTestar.Classe(Tb_Class.Text)
-            If iResp(0) = "0" Then
+            aRetorno = oValida.Classe(Tb_Class.Text)
+            If aRetorno(0) = "0" Then
                 e.Cancel = True
                 Tb_Class.Text = ""
                 MsgBox("Classificação indicada não existe!", MsgBoxStyle.Information, "Consultas iBD")

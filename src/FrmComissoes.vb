@@ -808,9 +808,9 @@ Public Class FrmComissoes
     End Sub
     Function OpenFile_Excel() As String
 
-        Dim [of] As New OpenFileDialog
+        Dim dlg As New OpenFileDialog
 
-        With [of]
+        With dlg
             .AddExtension = True
             .Filter = "Excel |*.xls*"
             .Multiselect = False
@@ -820,8 +820,8 @@ Public Class FrmComissoes
             .CheckPathExists = True
             .FileName = ""
         End With
-        If [of].ShowDialog() = DialogResult.OK Then
-            Return [of].FileName
+        If dlg.ShowDialog() = DialogResult.OK Then
+            Return dlg.FileName
         End If
         Return Nothing
     End Function

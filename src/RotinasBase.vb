@@ -40,16 +40,16 @@ Module RotinasBase
     End Function
 
     Public Function TransformaEmInteiro(ByRef anything As Object) As Integer
-        Dim TransformaEmLongRet As Integer = 0
+        Dim TransformaEmInteiroRet As Integer = 0
 
         Try
             ' Fractions round to the nearest even (2.5 gives 2, 3.5 gives 4); overflow or bad text
             ' gives 0.
-            TransformaEmLongRet = Convert.ToInt32(anything)
+            TransformaEmInteiroRet = Convert.ToInt32(anything)
         Catch objException As Exception
         End Try
 
-        Return TransformaEmLongRet
+        Return TransformaEmInteiroRet
     End Function
 
     Public Function TransformaEmString(ByRef anything As Object) As String
